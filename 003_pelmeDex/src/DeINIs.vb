@@ -3,24 +3,6 @@ Imports Microsoft.VisualBasic
 
 Public Class DeINIs
     ''' <summary>
-    ''' The ANSI entry points are used, so the section, key, value and file name are passed as ANSI
-    ''' text.
-    ''' </summary>
-    Private Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" _
-    (ByVal lpApplicationName As String, _
-     ByVal lpKeyName As String, _
-     ByVal lpDefault As String, _
-     ByVal lpReturnedString As String, _
-     ByVal nSize As Int32, _
-     ByVal lpFileName As String) As Int32
-
-    Private Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" _
-   (ByVal lpApplicationName As String, _
-    ByVal lpKeyName As String, _
-    ByVal lpString As String, _
-    ByVal lpFileName As String) As Int32
-
-    ''' <summary>
     ''' All three arguments are ByRef, so the caller's variables come back trimmed. The section
     ''' loses its brackets, and a file name with no dot gets ".ini", e.g. "Config" becomes
     ''' "Config.ini".
