@@ -29,6 +29,17 @@ Module Modulo
         Dim Cedula As String
     End Structure
 
+    ''' <summary>
+    ''' Access flags of the user actions, numbered as clsTablas seeds them in modulos.
+    ''' </summary>
+    Public Enum AccesoA As Short
+        Crear = 3
+        Editar = 4
+        Eliminar = 5
+        Modulos = 6
+        Buscar = 7
+    End Enum
+
     Public deBdD As New BasesDD
     Public deNube As New BasesDD
 
@@ -185,11 +196,11 @@ Module Modulo
         Dim DelReg As New pelmeDex.DelRegistro
         Dim Camino As String
         Camino = "Software\\ODBC\\ODBC.INI\\myodbc3-test"
-        DelReg.GrabarCadena(Camino, "SERVER", deNube.cRuta, pelmeDex.DelRegistro.Direcs.HKEY_CURRENT_USER)
-        DelReg.GrabarCadena(Camino, "DATABASE", deNube.cMiBase, pelmeDex.DelRegistro.Direcs.HKEY_CURRENT_USER)
-        DelReg.GrabarCadena(Camino, "UID", deNube.cUsuario, pelmeDex.DelRegistro.Direcs.HKEY_CURRENT_USER)
-        DelReg.GrabarCadena(Camino, "PWD", deNube.cPassword, pelmeDex.DelRegistro.Direcs.HKEY_CURRENT_USER)
-        DelReg.GrabarCadena(Camino, "PORT", deNube.cPuerto, pelmeDex.DelRegistro.Direcs.HKEY_CURRENT_USER)
+        DelReg.GrabarCadena(Camino, "SERVER", deNube.cRuta, pelmeDex.DelRegistro.Direcs.CURRENT_USER)
+        DelReg.GrabarCadena(Camino, "DATABASE", deNube.cMiBase, pelmeDex.DelRegistro.Direcs.CURRENT_USER)
+        DelReg.GrabarCadena(Camino, "UID", deNube.cUsuario, pelmeDex.DelRegistro.Direcs.CURRENT_USER)
+        DelReg.GrabarCadena(Camino, "PWD", deNube.cPassword, pelmeDex.DelRegistro.Direcs.CURRENT_USER)
+        DelReg.GrabarCadena(Camino, "PORT", deNube.cPuerto, pelmeDex.DelRegistro.Direcs.CURRENT_USER)
         DelReg = Nothing
     End Sub
     Public Sub jlEnter(ByVal e As System.Windows.Forms.KeyPressEventArgs, Optional ByVal stPlantilla As String = "")

@@ -124,7 +124,7 @@ Public Class Plugins
         Dim dbL As New BasesDD
         With dbL
             .cMiBase = "base_remota"
-            .cRuta = "203.0.113.10"
+            .cRuta = My.Settings.ServidorPlugins
             .cUsuario = "usuario_plugins"
             .cPassword = "<PASSWORD>"
             .cPuerto = 3306

@@ -43,6 +43,17 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        ''' <summary>
+        ''' Address of the server where PluginConexiones registers the plug-in connections.
+        ''' </summary>
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("203.0.113.10")> _
+        Public ReadOnly Property ServidorPlugins() As String
+            Get
+                Return CType(Me("ServidorPlugins"), String)
+            End Get
+        End Property
     End Class
 End Namespace
 
