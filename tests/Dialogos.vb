@@ -3,7 +3,8 @@
 ''' <summary>
 ''' Answers the modal dialogs that the program's code shows, from a WinForms timer, while that
 ''' code runs. Each visible modal form goes to responder, which answers it and returns True, or
-''' leaves it and returns False. The titles of the answered forms are returned.
+''' leaves it and returns False. The titles of the answered forms are returned. The responder runs
+''' after the tick, since Mono's timer doesn't tick again while a dialog opened in its tick is up.
 ''' </summary>
 Friend Module Dialogos
     Friend Function Responde(ByVal accion As Action, ByVal responder As Func(Of Form, Boolean)) As List(Of String)
@@ -11,7 +12,7 @@ Friend Module Dialogos
         Dim tmrRespuesta As New Timer With {.Interval = 300}
         AddHandler tmrRespuesta.Tick, Sub()
                                           For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList
-                                              If frm.Modal AndAlso frm.Visible AndAlso responder(frm) Then stTitulos.Add(frm.Text)
+                                              If frm.Modal AndAlso frm.Visible Then frm.BeginInvoke(New MethodInvoker(Sub() If frm.Visible AndAlso responder(frm) Then stTitulos.Add(frm.Text)))
                                           Next
                                       End Sub
         tmrRespuesta.Start()

@@ -130,13 +130,14 @@ Module Modulo
     End Sub 'ExtraerArchivo
     Public Sub GuardarArchivo(ByVal stArchivo As String)
         ' Names are stored in lowercase. ExtraerArchivo looks up the name exactly as it is given.
-        stArchivo = LCase(stArchivo)
+        ' The file itself is opened by its path as given, which a case-sensitive file system needs.
+        Dim stNombre As String = LCase(System.IO.Path.GetFileName(stArchivo))
         With deNube
             If (AbrirBDnube()) Then
                 Try
                     ' Deleting the existing row first makes the insert below act as a replace for
                     ' that file name.
-                    .EjecutarSQL(deNube, "DELETE FROM archivos WHERE Archivo='" & Replace(Replace(System.IO.Path.GetFileName(stArchivo), "\", "\\"), "'", "''") & "' LIMIT 1", True)
+                    .EjecutarSQL(deNube, "DELETE FROM archivos WHERE Archivo='" & Replace(Replace(stNombre, "\", "\\"), "'", "''") & "' LIMIT 1", True)
 
                     Dim dtsDatos As New System.Data.DataSet
                     Dim Adaptador As New System.Data.Odbc.OdbcDataAdapter
@@ -157,7 +158,7 @@ Module Modulo
                     Adaptador.Fill(dtsDatos, "archivos")
                     Dim rwsDatos As System.Data.DataRow
                     rwsDatos = dtsDatos.Tables("archivos").NewRow
-                    rwsDatos.Item("Archivo") = System.IO.Path.GetFileName(stArchivo)
+                    rwsDatos.Item("Archivo") = stNombre
                     rwsDatos.Item("Contenido") = datosbin
                     dtsDatos.Tables("archivos").Rows.Add(rwsDatos)
                     Adaptador.Update(dtsDatos, "archivos")
