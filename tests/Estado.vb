@@ -16,6 +16,10 @@ Friend Module Estado
         cApp.cElINI = IniDePrueba()
         cApp.cNumeroPlugIn = 57
         cApp.VesionTablas = 1
+        cApp.cFormatoFechaEd = "dd/MM/yy"
+        cApp.cFormatoFechaLe = "dd/MMM/yyyy"
+        cApp.cMascaraFecha = "00/00/0000"
+        cApp.cPlantillaFecha = "yyyy-MM-dd"
         deIni.EscribeIni("Conexión a la nube", "Base de datos a usar", BasePruebas, cApp.cElINI)
         Assert.True(CBool(New pelmeDex.Plugins().LeerDeConexion(deBdD, cApp.cElINI, New frmDatosDeConexion)))
         deBdD.EjecutarSQL(deBdD, "DROP DATABASE IF EXISTS " & BasePruebas, False)
@@ -36,10 +40,57 @@ Friend Module Estado
     ''' <summary>
     ''' The first column of the first row of a query on the tests' cloud database.
     ''' </summary>
-    Friend Function Consulta(ByVal stSQL As String) As String
+    Friend Function Consulta(ByVal stSQL As String, Optional ByVal stBase As String = BasePruebas) As String
         Dim cnn As Odbc.OdbcConnection = Nothing
-        deNube.AbrirBdD(cnn, deNube, BasePruebas)
+        deNube.AbrirBdD(cnn, deNube, stBase)
         Consulta = New Odbc.OdbcCommand(stSQL, cnn).ExecuteScalar & ""
         cnn.Close()
+    End Function
+
+    ''' <summary>
+    ''' Opens frmConsulta as tlsConsultas_Click does, as an MDI child, here of a shown window of
+    ''' the test's own: frmInicial can't be shown, since its Load runs the licence check.
+    ''' </summary>
+    Friend Function AbreConsulta() As frmConsulta
+        pbUsers.Usuario = "SUPERVISOR"
+        pbUsers.Nombre = "ADMINISTRADOR DEL SISTEMA"
+        pbUsers.Cedula = "CEDULA"
+        Dim frmPadre As New Form With {.IsMdiContainer = True, .Width = 1200, .Height = 700}
+        frmPadre.Show()
+        Dim frm As frmConsulta = Global.ExpedientesMedicos.My.MyProject.Forms.frmConsulta
+        frm.MdiParent = frmPadre
+        frm.Show()
+        Espera(Function() frm.TabPage2.Parent Is Nothing)
+        Return frm
+    End Function
+
+    Friend Sub Espera(ByVal condicion As Func(Of Boolean))
+        For i As Integer = 1 To 200
+            Application.DoEvents()
+            If condicion() Then Exit Sub
+            Threading.Thread.Sleep(20)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' A key as the control receives it from the keyboard.
+    ''' </summary>
+    Friend Sub Tecla(ByVal ctl As Control, ByVal kcTecla As Keys)
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {New KeyEventArgs(kcTecla)})
+    End Sub
+
+    Friend Sub Caracter(ByVal ctl As Control, ByVal chTecla As Char)
+        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {New KeyPressEventArgs(chTecla)})
+    End Sub
+
+    ''' <summary>
+    ''' Answers a question box with the given button.
+    ''' </summary>
+    Friend Function Contesta(ByVal drBoton As DialogResult) As Func(Of Form, Boolean)
+        Return Function(frm)
+                   If frm.GetType.Name <> "MessageBoxForm" Then Return False
+                   frm.DialogResult = drBoton
+                   Return True
+               End Function
     End Function
 End Module

@@ -41,9 +41,9 @@ Public Class frmBusqueda
 
     Private Sub txtBuscar_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtBuscar.KeyDown
         If e.KeyCode = Keys.Escape then
-            ' Hide rather than Close keeps the instance alive for the caller. FormClosed, and with
-            ' it GrabaCoordenadas, does not run here.
-            Hide
+            ' The dialog result ends ShowDialog and keeps the instance alive for the caller; Mono
+            ' leaves the other forms disabled when a modal form is only hidden.
+            DialogResult = DialogResult.Cancel
         Else
             Teclas(e.KeyCode)
         End If
@@ -185,7 +185,7 @@ Public Class frmBusqueda
         ' The guard avoids reading CurrentRow on an empty grid.
         If DataGridView1.Rows.Count > 0 Then
             varLlave = DataGridView1.Item(0,DataGridView1.CurrentRow.Index).Value
-            Hide
+            DialogResult = DialogResult.OK
         End If
     End Sub    'Aceptar
     

@@ -204,6 +204,7 @@ Public Class frmConsulta
         ' Only the consultation tab stays attached; history and general data return when a patient
         ' is accepted.
         TabPage1.Parent = TabControl
+        TabControl.SelectedTab = TabPage1
         TabPage3.Parent = Nothing
         TabPage2.Parent = Nothing
 
@@ -422,8 +423,12 @@ Public Class frmConsulta
                 If SiOno("El nombre indicado no está registrado en la base de datos. ¿Desea registrarlo?", "Paciente nuevo") Then
                     btnCancelar.Visible = True
 
-                    TabPage1.Parent = Nothing
+                    ' The general-data tab goes in and is selected before the consultation tab
+                    ' leaves: Mono fails on a tab control left without pages, and doesn't show a
+                    ' page that becomes selected only because another one left.
                     TabPage2.Parent = TabControl
+                    TabControl.SelectedTab = TabPage2
+                    TabPage1.Parent = Nothing
 
                     Label3.Text = txtNombre.Text.Trim
                     rdbMasculino.Checked = True
