@@ -206,7 +206,9 @@ Public Class abcUsuarios
                     With deNube
                         .AgregaCampo("Usuario", "Encode('" + TextoSQL(txtUsuario.Text) + "','963')", Space(0))
                         .AgregaCampo("Nombre", "Encode('" + TextoSQL(txtNombre.Text) + "','369')", Space(0))
-                        .AgregaCampo("Codigo", "Encode('" + TextoSQL(txtPass3.Text) + "','693')", Space(0))
+                        ' The password is written only for a new user or after Cambiar, so other
+                        ' changes keep it.
+                        If lnId = 0 Or txtPass3.Visible Then .AgregaCampo("Codigo", "Encode('" + TextoSQL(txtPass3.Text) + "','693')", Space(0))
                         .AgregaCampo("Cedula", "Encode('" + TextoSQL(txtCedula.Text) + "','396')", Space(0))
 
                         If lnId = 0 Then
@@ -258,9 +260,12 @@ Public Class abcUsuarios
     End Sub
     Private Sub cmdListar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdListar.Click
         If Modulo.Accede(AccesoA.Buscar, True) Then
+            ' The page to show goes in and is selected before the others leave: Mono fails on a
+            ' tab control left without pages, and doesn't show a page selected only by removal.
+            TabPage3.Parent = TabControl1
+            TabControl1.SelectedTab = TabPage3
             TabPage1.Parent = Nothing
             TabPage2.Parent = Nothing
-            TabPage3.Parent = TabControl1
             If Modulo.AbrirBDnube(True) Then
                 Dim ds As New DataSet
                 If Búsquedas.AbrirDataSet(ds, "usuarios order by Nombre", "Cast(Decode(Usuario,'963') as char) as Usuario,Cast(Decode(Nombre,'369') as char) as Nombre,Id", True) = 0 Then
@@ -291,14 +296,16 @@ Public Class abcUsuarios
         txtUsuario.Focus()
     End Sub
     Private Sub btnRegresar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRegresar.Click
-        TabPage3.Parent = Nothing
         TabPage1.Parent = TabControl1
+        TabControl1.SelectedTab = TabPage1
+        TabPage3.Parent = Nothing
         txtUsuario.Focus()
     End Sub
     Private Sub btnRegresar2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRegresar2.Click
         trvModulos.Visible = False
-        TabPage2.Parent = Nothing
         TabPage1.Parent = TabControl1
+        TabControl1.SelectedTab = TabPage1
+        TabPage2.Parent = Nothing
     End Sub
     Private Sub btnGrabar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGrabar.Click
         stModulos = deMods.CadenaModulos(trvModulos, stModulos)
@@ -314,6 +321,7 @@ Public Class abcUsuarios
             deMods.CargarModulos(trvModulos, stModulos)
             trvModulos.Visible = True
             TabPage2.Parent = TabControl1
+            TabControl1.SelectedTab = TabPage2
             TabPage1.Parent = Nothing
         End If
     End Sub
