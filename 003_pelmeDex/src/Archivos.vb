@@ -24,6 +24,8 @@ Public Class Archivos
     ''' </summary>
     Public Sub AbreDocumento(ByVal stArchivo As String, Optional ByVal inVentana As Integer = 0, Optional ByVal inMostrar As Integer = 1)
         Dim psInicio As New System.Diagnostics.ProcessStartInfo(stArchivo)
+        ' Mono can't hand a document to its program itself; on Unix xdg-open does.
+        If System.Environment.OSVersion.Platform = System.PlatformID.Unix Then psInicio = New System.Diagnostics.ProcessStartInfo("xdg-open", """" & stArchivo.Replace("\", "/") & """")
         psInicio.UseShellExecute = True
         If inMostrar = 0 Then psInicio.WindowStyle = System.Diagnostics.ProcessWindowStyle.Hidden
         System.Diagnostics.Process.Start(psInicio)

@@ -290,7 +290,8 @@ Public Class BasesDD
 			End If
 		End If
 
-		Sql = Sql & stCondicion
+		' A condition given with its own "where" is set apart from the last value too.
+		Sql = Sql & Space(1) & stCondicion
 		cm.CommandText = Sql
 		cm.ExecuteNonQuery()
 		clnCampos = New Collection

@@ -2,7 +2,10 @@ Imports Microsoft.VisualBasic
 
 Public Class Controles
     Private Sub PonerMascara(ByVal mkeFecha As System.Windows.Forms.MaskedTextBox, ByVal stMascara As String)
+        ' The text is put back through the new mask, as .NET does itself; Mono drops it.
+        Dim stTexto As String = mkeFecha.Text
         mkeFecha.Mask = stMascara
+        mkeFecha.Text = stTexto
     End Sub
     ''' <summary>
     ''' Meant for a KeyPress handler. Enter becomes a Tab to the next control. An optional template
