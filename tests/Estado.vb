@@ -48,19 +48,24 @@ Friend Module Estado
     End Function
 
     ''' <summary>
-    ''' Opens frmConsulta as tlsConsultas_Click does, as an MDI child, here of a shown window of
-    ''' the test's own: frmInicial can't be shown, since its Load runs the licence check.
+    ''' Opens a form of the program as the menus of frmInicial do, as an MDI child, here of a shown
+    ''' window of the test's own: frmInicial can't be shown, since its Load runs the licence check.
+    ''' It waits for the form's first Activated, which takes off the given tab.
     ''' </summary>
+    Friend Sub AbreHija(ByVal frm As Form, ByVal tpaQuitada As TabPage)
+        Dim frmPadre As New Form With {.IsMdiContainer = True, .Width = 1200, .Height = 700}
+        frmPadre.Show()
+        frm.MdiParent = frmPadre
+        frm.Show()
+        Espera(Function() tpaQuitada.Parent Is Nothing)
+    End Sub
+
     Friend Function AbreConsulta() As frmConsulta
         pbUsers.Usuario = "SUPERVISOR"
         pbUsers.Nombre = "ADMINISTRADOR DEL SISTEMA"
         pbUsers.Cedula = "CEDULA"
-        Dim frmPadre As New Form With {.IsMdiContainer = True, .Width = 1200, .Height = 700}
-        frmPadre.Show()
         Dim frm As frmConsulta = Global.ExpedientesMedicos.My.MyProject.Forms.frmConsulta
-        frm.MdiParent = frmPadre
-        frm.Show()
-        Espera(Function() frm.TabPage2.Parent Is Nothing)
+        AbreHija(frm, frm.TabPage2)
         Return frm
     End Function
 

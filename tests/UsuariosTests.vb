@@ -9,12 +9,8 @@ Public Class UsuariosTests
         Inicio()
         Consulta("INSERT INTO usuarios (Usuario,Nombre,Codigo,Modulos,Cedula) VALUES (Encode('PEDRO','963'),Encode('PEDRO PEREZ','369'),Encode('','693'),Encode('" & StrDup(500, "N") & "','936'),Encode('123','396'))")
         pbUsers.Modulos = If(stModulos, StrDup(500, "S"))
-        Dim frmPadre As New Form With {.IsMdiContainer = True, .Width = 1000, .Height = 700}
-        frmPadre.Show()
         Dim frm As abcUsuarios = Global.ExpedientesMedicos.My.MyProject.Forms.abcUsuarios
-        frm.MdiParent = frmPadre
-        frm.Show()
-        Espera(Function() frm.TabPage2.Parent Is Nothing)
+        AbreHija(frm, frm.TabPage2)
         Return frm
     End Function
 
