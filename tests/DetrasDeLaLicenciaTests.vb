@@ -7,7 +7,7 @@ Public Class DetrasDeLaLicenciaTests
         Assert.Equal("00", cApp.cClaveFarmacia)
         deBdD.EjecutarSQL(deBdD, "DROP DATABASE " & BasePruebas, False)
         deIni.EscribeIni("Identificación farmacia", "Clave", "ABC", cApp.cElINI)
-        deIni.EscribeIni("Conexión a la nube", "Servidor", laCripto.Encripta("servidormalo"), cApp.cElINI)
+        deIni.EscribeIni("Conexión a la nube", "Servidor", laCripto.Encripta("127.0.0.2"), cApp.cElINI)
         Dim blConecto As Boolean
 
         Dim stDialogos As List(Of String) = Responde(Sub() blConecto = CBool(Invoca(frm, "ConectaAlaNube")),

@@ -3,7 +3,7 @@ Public Class InicioTests
     Public Sub LeerDeConexionAbreDatos1ConLosDatosQueCorrigeElDialogo()
         Dim laCripto As New pelmeDex.Criptografia
         cApp.cElINI = IniDePrueba()
-        Call New pelmeDex.DeINIs().EscribeIni("Conexión", "Servidor", laCripto.Encripta("servidormalo"), cApp.cElINI)
+        Call New pelmeDex.DeINIs().EscribeIni("Conexión", "Servidor", laCripto.Encripta("127.0.0.2"), cApp.cElINI)
         Dim frmConexion As New frmDatosDeConexion
         Dim deLocal As New pelmeDex.BasesDD
         Dim stMostrado As String = Nothing
@@ -19,7 +19,7 @@ Public Class InicioTests
                  End Function)
 
         Assert.True(CBool(blEntra))
-        Assert.Equal("servidormalo", stMostrado)
+        Assert.Equal("127.0.0.2", stMostrado)
         Assert.Equal("localhost", deLocal.cRuta)
         Assert.Equal("datos1", deLocal.cMiBase)
         IO.File.Delete(cApp.cElINI)
