@@ -23,6 +23,19 @@ Public Class UsuariosTests
         Return Consulta("SELECT Cast(Decode(" & stCampo & ",'" & stClave & "') as char) FROM usuarios WHERE Decode(Usuario,'963')='" & stUsuario & "'")
     End Function
 
+    ''' <summary>
+    ''' Signs in through frmLogin, returning the titles of the messages that it shows.
+    ''' </summary>
+    Private Function Entra(ByVal stUsuario As String, ByVal stClave As String) As List(Of String)
+        pbUsers.Usuario = Space(0)
+        Dim frmEntrada As New frmLogin
+        frmEntrada.Show()
+        frmEntrada.txtUsuario.Text = stUsuario
+        frmEntrada.txtPassword.Text = stClave
+        Entra = Responde(Sub() frmEntrada.btnAceptar.PerformClick(), AddressOf CierraMensaje)
+        frmEntrada.Close()
+    End Function
+
     <Fact>
     Public Sub AceptarMuestraAlUsuarioSegunLosAccesos()
         Dim frm As abcUsuarios = AbreUsuarios(StrDup(4, "S") & "N")
@@ -46,13 +59,19 @@ Public Class UsuariosTests
     Public Sub GrabarRegistraAlNuevoSinAccesosYCambiaNombreYContraseña()
         Dim frm As abcUsuarios = AbreUsuarios()
         Assert.Equal({"Nuevo usuario"}, Responde(Sub() Busca(frm, "LUIS"), Contesta(DialogResult.Yes)))
+        Assert.Equal({False, True, True, True, True}, {frm.Label5.Visible, frm.Label3.Visible, frm.txtPass2.Visible, frm.Label4.Visible, frm.txtPass3.Visible})
         frm.txtNombre.Text = "LUIS LOPEZ"
         frm.txtCedula.Text = "456"
+        frm.txtPass2.Text = "CLAVE"
+        frm.txtPass3.Text = "OTRA"
+        Assert.Equal({"Alerta"}, Responde(Sub() frm.cmdGrabar.PerformClick(), AddressOf CierraMensaje))
+        frm.txtPass3.Text = "CLAVE"
         Responde(Sub() frm.cmdGrabar.PerformClick(), Contesta(DialogResult.Yes))
         Assert.Equal(StrDup(500, "N"), Valor("Modulos", "936", "LUIS"))
         Assert.Equal("456", Valor("Cedula", "396", "LUIS"))
 
         Busca(frm, "PEDRO")
+        Assert.False(frm.txtPass2.Visible Or frm.txtPass3.Visible)
         frm.txtNombre.Text = "PEDRO PAZ"
         frm.cmdCambiar.PerformClick()
         frm.txtPass1.Text = ""
@@ -70,6 +89,8 @@ Public Class UsuariosTests
         frm.txtCedula.Text = "789"
         Responde(Sub() frm.cmdGrabar.PerformClick(), Contesta(DialogResult.Yes))
         Assert.Equal("789|NUEVA", Valor("Cedula", "396", "PEDRO") & "|" & Valor("Codigo", "693", "PEDRO"))
+        Assert.Equal({"Entrada al sistema"}, Entra("LUIS", ""))
+        Assert.Empty(Entra("LUIS", "CLAVE"))
         frm.MdiParent.Close()
     End Sub
 
@@ -100,15 +121,7 @@ Public Class UsuariosTests
         Assert.Equal("NSSSNSS" & StrDup(493, "N"), Valor("Modulos", "936", "PEDRO"))
         Assert.True(frm.txtNombre.CanSelect)
 
-        pbUsers.Usuario = Space(0)
-        Dim frmEntrada As New frmLogin
-        Responde(Sub() frmEntrada.ShowDialog(),
-                 Function(frmAbierta)
-                     If frmAbierta IsNot frmEntrada Then Return False
-                     frmEntrada.txtUsuario.Text = "PEDRO"
-                     frmEntrada.btnAceptar.PerformClick()
-                     Return True
-                 End Function)
+        Entra("PEDRO", "")
         Assert.Equal({False, True, True, False, True}, {Accede(1), Accede(2), Accede(3), Accede(5), Accede(7)})
         frm.MdiParent.Close()
     End Sub

@@ -140,6 +140,10 @@ Public Class abcUsuarios
                 Call Controles(True) 'Hace el ingreso del nuevo usuario        
                 Label5.Visible = False
                 txtPass1.Visible = False
+                Label3.Visible = True
+                Label4.Visible = True
+                txtPass2.Visible = True
+                txtPass3.Visible = True
                 txtNombre.Focus()
             Else
                 txtUsuario.Focus()
