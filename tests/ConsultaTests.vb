@@ -134,9 +134,12 @@ Public Class ConsultaTests
             Assert.Equal("1", frm.mhgMedicina.TextMatrix(1, 3))
             Cantidad(frm, "3"c)
             frm.mhgMedicina.Row = 1
+            frm.txtMedicina.Focus()
             frm.txtMedicina.Text = "Una cada 8 horas"
-            GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.txtMedicina, {EventArgs.Empty})
+            frm.mhgMedicina.Focus()
+            Application.DoEvents()
             frm.mhgMedicina.Row = 2
+            Assert.Equal("", frm.txtMedicina.Text)
             EligeProducto(frm, "para")
             Responde(Sub() frm.btnGrabar2.PerformClick(), Contesta(DialogResult.Yes))
         Finally
@@ -187,8 +190,12 @@ Public Class ConsultaTests
         Dim frm As frmConsulta = Paciente()
         Consultar(frm)
         Consulta("INSERT INTO consultas (IdCliente,Sintomas,Indicaciones) VALUES (41,'Fiebre','Reposo')")
+        Consulta("INSERT INTO consultasdetalle (IdReceta,NoMedicamento,Clave,Indicaciones) VALUES (2,1,'PAR500','Cada 6 horas')")
+        Call New pelmeDex.DeINIs().EscribeIni("Historial", "Columna 1", "150", cApp.cElINI)
         Acepta(frm, "JUAN PEREZ")
-        frm.TabPage3.Parent = frm.TabControl
+        frm.TabControl.SelectedTab = frm.TabPage3
+        Application.DoEvents()
+        Assert.Equal({"No. receta", "150", "False"}, {frm.dtgHistorial.Columns(0).HeaderText, CStr(frm.dtgHistorial.Columns(1).Width), CStr(frm.dtgMedicina.Columns(3).Visible)})
         Assert.Equal({2, 1}, frm.dtgHistorial.Rows.Cast(Of DataGridViewRow).Select(Function(r) CInt(r.Cells(0).Value)))
         frm.dtgHistorial.CurrentCell = frm.dtgHistorial.Item(0, 1)
         Espera(Function() frm.txtSintomas2.Text <> "")

@@ -315,6 +315,9 @@ Public Class frmConsulta
                     Application.DoEvents()
 
                     With dtgHistorial
+                        ' Made before binding: Mono rebuilds the bound columns when the grid's
+                        ' window is made, which is only when its page first shows.
+                        Dim ptrVentana As IntPtr = .Handle
                         .DataSource = ds
                         .DataMember = "consultas"
 
@@ -792,9 +795,10 @@ Public Class frmConsulta
     End Sub
 
     ''' <summary>
-    ''' The typed indications reach hidden column 4 only when focus leaves the box.
+    ''' The typed indications reach hidden column 4 only when focus leaves the box. On Leave, since
+    ''' Mono raises LostFocus only after the grid's Enter has refilled the box.
     ''' </summary>
-    Private Sub txtMedicina_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMedicina.LostFocus
+    Private Sub txtMedicina_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMedicina.Leave
         mhgMedicina.TextMatrix(mhgMedicina.Row, 4) = txtMedicina.Text
     End Sub
 
@@ -928,6 +932,8 @@ Public Class frmConsulta
                 Application.DoEvents()
 
                 With dtgMedicina
+                    ' Made before binding, as dtgHistorial's.
+                    Dim ptrVentana As IntPtr = .Handle
                     .DataSource = ds
                     .DataMember = "consultasdetalle"
 
