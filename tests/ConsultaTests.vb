@@ -76,6 +76,9 @@ Public Class ConsultaTests
         cApp.cClaveFarmacia = "AB"
         Responde(Sub() Acepta(frm, "MARIA LOPEZ"), Contesta(DialogResult.Yes))
         Assert.True(frm.btnGrabar.CanSelect)
+        frm.mkeFecha.Focus()
+        Tecla(frm.mkeFecha, Keys.Enter)
+        Assert.Same(frm.chkGluten, frm.ActiveControl)
         frm.rdbFemenino.Checked = True
         frm.cmbEstadoCivil.SelectedIndex = 3
         frm.chkCeliaco.Checked = True

@@ -8,6 +8,7 @@ Public Class FormaDeReja
     Public Reja As New AxMSHFlexGrid With {.Width = 600, .Height = 200}
     Public Edicion As New pelmeDex.EdicionGrid
     Public Suprimidos As New List(Of Integer)
+    Public Validados As New List(Of String)
 
     Public Sub New()
         Controls.Add(Reja)
@@ -15,13 +16,14 @@ Public Class FormaDeReja
         Edicion.frmVentana = Me
         Edicion.FlexGrid = Reja
         Edicion.AgregaColumna(1, 0, "!", 10, "", "", "Valida", "Ayuda")
-        Edicion.AgregaColumna(2, 1, "", 0, "dd/MM/yyyy", "00/00/0000", "", "", "", 0, "", "dd/MMM/yyyy")
+        Edicion.AgregaColumna(2, 1, "", 0, "dd/MM/yyyy", "00/00/0000", "Valida", "", "", 0, "", "dd/MMM/yyyy")
         Edicion.AgregaColumna(3, 2, "", 0, "", "", "", "", "Llena")
         Edicion.AgregaColumna(4, 3, "1")
         Show()
     End Sub
 
     Public Function Valida(ByVal stTexto As String, ByVal lnR As Integer, ByVal inC As Integer) As Boolean
+        Validados.Add(stTexto & "@" & inC)
         Return stTexto <> "Z"
     End Function
 
@@ -77,19 +79,24 @@ Public Class EdicionGridTests
     <Fact>
     Public Sub FechaListaMarcaYAyuda()
         Dim frm As New FormaDeReja
-        frm.Edicion.CambioAutomatico = False
         frm.Reja.Row = 1
         frm.Reja.Col = 2
+        frm.Reja.TextMatrix(1, 2) = "VIEJA"
         Caracter(frm.Reja, "1"c)
         frm.Editor.Text = "15122026"
-        ' Mono's masked box doesn't raise KeyPress from OnKeyPress, so the handler gets the key.
-        GetType(pelmeDex.EdicionGrid).GetMethod("mkeCelda_KeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.Edicion, {frm.Editor, New KeyPressEventArgs(ChrW(13))})
-        Assert.Equal(Format(#12/15/2026#, "dd/MMM/yyyy"), frm.Reja.TextMatrix(1, 2))
+        Tecla(frm.Editor, Keys.Escape)
+        Assert.Null(frm.Editor)
+        Assert.Equal("VIEJA", frm.Reja.TextMatrix(1, 2))
 
-        frm.Reja.Col = 3
-        Caracter(frm.Reja, ChrW(13))
+        Caracter(frm.Reja, "1"c)
+        frm.Editor.Text = "15122026"
+        Tecla(frm.Editor, Keys.Enter)
+        Assert.Equal(Format(#12/15/2026#, "dd/MMM/yyyy"), frm.Reja.TextMatrix(1, 2))
         Dim cmbLista As ComboBox = Assert.IsType(Of ComboBox)(frm.Editor)
+        Assert.Same(cmbLista, frm.ActiveControl)
+        Assert.Equal({"15/12/2026@2"}, frm.Validados)
         Assert.Equal(2, cmbLista.Items.Count)
+        frm.Edicion.CambioAutomatico = False
         cmbLista.Text = "VERDE"
         Caracter(cmbLista, ChrW(13))
         Assert.Equal("VERDE", frm.Reja.TextMatrix(1, 3))

@@ -540,6 +540,9 @@ Public Class frmConsulta
 
     Private Sub mkeFecha_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles mkeFecha.KeyDown
         Teclas(e.KeyCode)
+        ' Mono's masked box raises no KeyPress, and a Tab sent from it doesn't reach the group box
+        ' that follows, so Enter moves on from here; the KeyPress that Windows raises is suppressed.
+        If e.KeyCode = Keys.Enter Then e.SuppressKeyPress = True : SelectNextControl(mkeFecha, True, True, True, True)
     End Sub
 
     Private Sub mkeFecha_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles mkeFecha.KeyPress

@@ -122,7 +122,9 @@ Public Class EdicionGrid
 		ctls = New Controles
 		If KeyAscii = 13 Then 
 			KeyAscii = 0
-			SiPasaTexto(txtCelda.Text, False, txtCelda)
+			' The text goes as a copy: passed ByRef, it would be written back into the box after the
+			' next column's editor, maybe this same box, has opened.
+			SiPasaTexto((txtCelda.Text), False, txtCelda)
 			
 		ElseIf KeyAscii = 27 Then 
 			KeyAscii = 0
@@ -171,7 +173,7 @@ Public Class EdicionGrid
 		
 		If KeyAscii = 13 Then 
 			KeyAscii = 0
-			SiPasaTexto(cmbCelda.Text, False, cmbCelda)
+			SiPasaTexto((cmbCelda.Text), False, cmbCelda) ' A copy, as in the text box.
 			
 		ElseIf KeyAscii = 27 Then 
 			KeyAscii = 0
@@ -209,6 +211,12 @@ Public Class EdicionGrid
 		Dim KeyCode As Short = eventArgs.KeyCode
 		Dim Shift As Short = eventArgs.KeyData \ &H10000
 		LasDeKeyDown(KeyCode, Shift, mkeCelda.Text, True, mkeCelda)
+		' Mono's masked box raises no KeyPress, so Enter and Escape go to it from here, and the
+		' KeyPress that Windows raises as well is suppressed.
+		If KeyCode = 13 Or KeyCode = 27 Then
+			eventArgs.SuppressKeyPress = True
+			mkeCelda_KeyPress(eventSender, New System.Windows.Forms.KeyPressEventArgs(Chr(KeyCode)))
+		End If
 	End Sub
 	
 	Private Sub mkeCelda_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles mkeCelda.KeyPress
@@ -220,7 +228,7 @@ Public Class EdicionGrid
 			If Validado(mkeCelda.Text, True) Then
 				blYaValidado = True
 				blPasarAlaReja = True
-				PasarTextoAlaReja(mvarCambioAutomatico, mkeCelda, mkeCelda.Text)
+				PasarTextoAlaReja(mvarCambioAutomatico, mkeCelda, (mkeCelda.Text)) ' A copy, as in the text box.
 			End If
 		ElseIf KeyAscii = 27 Then 
 			KeyAscii = 0
@@ -426,10 +434,12 @@ Public Class EdicionGrid
 				CallByName(mvarFrm, xCol.DespuesDeEditar, VbMethod, mfgGrid.Row, mfgGrid.Col)
 			End If
 		End If
-		' The column change happens only after the text is stored and the box hidden.
+		' The column change happens only after the text is stored and the box hidden. The grid takes
+		' the focus first, since Mono leaves it on a hidden box: the box's Leave and Validating then
+		' run for its own cell, before the next editor opens.
 		cntControl.Visible = False
-		If blCambiarColumna Then CambiarDeColumna()
 		mfgGrid.Focus()
+		If blCambiarColumna Then CambiarDeColumna()
 	End Sub
 	
 	Private Sub CambiarDeColumna()
