@@ -122,9 +122,7 @@ Public Class EdicionGrid
 		ctls = New Controles
 		If KeyAscii = 13 Then 
 			KeyAscii = 0
-			' The text goes as a copy: passed ByRef, it would be written back into the box after the
-			' next column's editor, maybe this same box, has opened.
-			SiPasaTexto((txtCelda.Text), False, txtCelda)
+			SiPasaTexto(txtCelda.Text, False, txtCelda)
 			
 		ElseIf KeyAscii = 27 Then 
 			KeyAscii = 0
@@ -173,7 +171,7 @@ Public Class EdicionGrid
 		
 		If KeyAscii = 13 Then 
 			KeyAscii = 0
-			SiPasaTexto((cmbCelda.Text), False, cmbCelda) ' A copy, as in the text box.
+			SiPasaTexto(cmbCelda.Text, False, cmbCelda)
 			
 		ElseIf KeyAscii = 27 Then 
 			KeyAscii = 0
@@ -228,7 +226,7 @@ Public Class EdicionGrid
 			If Validado(mkeCelda.Text, True) Then
 				blYaValidado = True
 				blPasarAlaReja = True
-				PasarTextoAlaReja(mvarCambioAutomatico, mkeCelda, (mkeCelda.Text)) ' A copy, as in the text box.
+				PasarTextoAlaReja(mvarCambioAutomatico, mkeCelda, mkeCelda.Text)
 			End If
 		ElseIf KeyAscii = 27 Then 
 			KeyAscii = 0
@@ -406,9 +404,11 @@ Public Class EdicionGrid
 	End Sub
 	
 	''' <summary>
-	''' Returns False and leaves the editor open when validation fails.
+	''' Returns False and leaves the editor open when validation fails. It and PasarTextoAlaReja
+	''' take the text ByVal: ByRef wrote the old text back into the box after the next column's
+	''' editor, maybe that same box, had opened.
 	''' </summary>
-	Private Function SiPasaTexto(ByRef stContenido As String, ByRef blEsFecha As Boolean, ByRef cntObj As System.Windows.Forms.Control) As Boolean
+	Private Function SiPasaTexto(ByVal stContenido As String, ByRef blEsFecha As Boolean, ByRef cntObj As System.Windows.Forms.Control) As Boolean
 		SiPasaTexto = False
 		If Validado(stContenido, blEsFecha) Then
 			SiPasaTexto = True
@@ -418,7 +418,7 @@ Public Class EdicionGrid
 		End If
 	End Function
 	
-	Private Sub PasarTextoAlaReja(ByRef blCambiarColumna As Boolean, ByRef cntControl As System.Windows.Forms.Control, ByRef stContenido As String)
+	Private Sub PasarTextoAlaReja(ByRef blCambiarColumna As Boolean, ByRef cntControl As System.Windows.Forms.Control, ByVal stContenido As String)
 		If blPasarAlaReja Then
 			' FormatoFecha wins over Formato; with neither, the text is stored as typed. The value
 			' goes to the lnRen/byCol captured in EditaCelda, while DespuesDeEditar receives the
