@@ -5,7 +5,7 @@ Public Class ConsultaTests
         Consulta("DELETE FROM textosclientes", "datos1")
         Consulta("DELETE FROM productos", "datos1")
         Consulta("INSERT INTO productos (Id,Clave,Descrip) VALUES (1,'AMX500','AMOXICILINA 500 MG'),(2,'PAR500','PARACETAMOL 500 MG')", "datos1")
-        Consulta("INSERT INTO clientes (Id,Clave,Nombre,Genero,EstadoCivil,FechaNacimiento,NoSal,Diabetes) VALUES (41,'00-0000041','JUAN PEREZ','M','C','1980-05-17',1,1),(7,'00-0000007','ANA PEREZ LOPEZ','F','S','1990-01-02',0,0)")
+        Consulta("INSERT INTO clientes (Id,Clave,Nombre,Genero,EstadoCivil,FechaNacimiento,NoSal,Diabetes) VALUES (41,'00-0000041','JUAN PEREZ','M','C','1980-05-17',1,1),(7,'00-0000007','ANA PEREZ LOPEZ','F','S',NULL,0,0)")
         Consulta("INSERT INTO textosclientes (Clave,Notas) VALUES ('00-0000041','Alergia a penicilina')")
         Return AbreConsulta()
     End Function
@@ -36,6 +36,10 @@ Public Class ConsultaTests
         Assert.True(frm.txtSintomas.Enabled And Not frm.txtNombre.Enabled)
         Assert.Equal("JUAN PEREZ|1980-05-17|1", Consulta("SELECT CONCAT_WS('|',Nombre,FechaNacimiento,Diabetes) FROM clientes WHERE Clave='00-0000041'", "datos1"))
         Assert.Equal("Alergia a penicilina", Consulta("SELECT Notas FROM textosclientes WHERE Clave='00-0000041'", "datos1"))
+
+        frm.btnContinuar.PerformClick()
+        Acepta(frm, "ANA PEREZ LOPEZ")
+        Assert.Equal(frm.mkeFecha.Tag & "|", frm.mkeFecha.Text & "|" & frm.txtFicha.Text)
         Cierra(frm)
     End Sub
 

@@ -8,19 +8,25 @@ Public Class DetrasDeLaLicenciaTests
         deBdD.EjecutarSQL(deBdD, "DROP DATABASE " & BasePruebas, False)
         deIni.EscribeIni("Identificación farmacia", "Clave", "ABC", cApp.cElINI)
         deIni.EscribeIni("Conexión a la nube", "Servidor", laCripto.Encripta("127.0.0.2"), cApp.cElINI)
+        Consulta("CREATE USER IF NOT EXISTS sinderechos@localhost", "datos1")
+        deIni.EscribeIni("Conexión a la nube", "Usuario", laCripto.Encripta("sinderechos"), cApp.cElINI)
         Dim blConecto As Boolean
+        Dim stNegados As String = "SELECT VARIABLE_VALUE FROM information_schema.GLOBAL_STATUS WHERE VARIABLE_NAME='ACCESS_DENIED_ERRORS'"
+        Dim inNegados As Integer = CInt(Consulta(stNegados, "datos1"))
 
         Dim stDialogos As List(Of String) = Responde(Sub() blConecto = CBool(Invoca(frm, "ConectaAlaNube")),
             Function(frmAbierta)
                 Dim frmNube As frmConexionNube = TryCast(frmAbierta, frmConexionNube)
                 If frmNube Is Nothing OrElse frmNube.blEntrando Then Return False
+                If frmNube.txtServidor.Text = "localhost" Then frmNube.txtUsuario.Text = "root"
                 frmNube.txtServidor.Text = "localhost"
                 frmNube.btnAceptar.PerformClick()
                 Return True
             End Function)
 
         Assert.True(blConecto)
-        Assert.Equal({"Conexión a la nube"}, stDialogos)
+        Assert.Equal({"Conexión a la nube", "Conexión a la nube"}, stDialogos)
+        Assert.Equal(2, CInt(Consulta(stNegados, "datos1")) - inNegados)
         Assert.Equal("AB", cApp.cClaveFarmacia)
         Assert.Equal("AB", deIni.LeeIni("Identificación farmacia", "Clave", cApp.cElINI))
         Assert.Equal(BasePruebas, deNube.cMiBase)

@@ -145,6 +145,18 @@ Public Class UsuariosTests
     End Sub
 
     <Fact>
+    Public Sub CargarModulosPoneCadaRenglonBajoSuPadre()
+        Inicio()
+        Consulta("INSERT INTO modulos (Modulo,Nivel,Nombre,Acceso) VALUES (35,3,'Registrar con receta','008'),(80,1,'Reportes','009'),(90,2,'Recetas','010')")
+        Dim trvArbol As New TreeView
+        Call New clsDeModulos().CargarModulos(trvArbol, StrDup(500, "S"))
+        Assert.Equal({"Consultas", "Catálogo de usuarios", "Reportes"}, trvArbol.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+        Assert.Equal({"Registrar usuario", "Modificar usuario", "Eliminar usuario", "Definir accesos", "Listar usuarios"}, trvArbol.Nodes(1).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+        Assert.Equal("Registrar con receta", trvArbol.Nodes(1).Nodes(0).Nodes(0).Text)
+        Assert.Equal("Recetas", trvArbol.Nodes(2).Nodes(0).Text)
+    End Sub
+
+    <Fact>
     Public Sub CadenaModulosSoloDaSAHijosDePadresMarcados()
         Dim trvArbol As New TreeView
         trvArbol.Nodes.Add("A").Tag = 1

@@ -125,6 +125,7 @@ Module Modulo
                 dtsDatos = Nothing
                 Adaptador = Nothing
             End If
+            CierraConexion(cApp.cnnNube)
         End If 'Abrir comexión con la Nube.
 
     End Sub 'ExtraerArchivo

@@ -2,9 +2,10 @@ Public Class clsDeModulos
     ''' <summary>
     ''' Rows at byNivel become children of NodoPadre. A deeper row is passed to a recursive call on
     ''' the last child added, so every deeper row must come right after its parent. The loop stops
-    ''' on a row above this level.
+    ''' on a row above this level and returns True with that row still current, or False when the
+    ''' rows end.
     ''' </summary>
-    Private Sub AgregaHijos(ByVal NodoPadre As TreeNode, ByVal byNivel As Byte, ByRef rst As System.Data.Odbc.OdbcDataReader, ByVal stModulos As String)
+    Private Function AgregaHijos(ByVal NodoPadre As TreeNode, ByVal byNivel As Byte, ByRef rst As System.Data.Odbc.OdbcDataReader, ByVal stModulos As String) As Boolean
         Dim inAcceso As Short
         While rst.Item("Nivel") >= byNivel
             If rst.Item("Nivel") = byNivel Then
@@ -15,11 +16,13 @@ Public Class clsDeModulos
                 ' be 1 or more.
                 NodoPadre.Nodes(NodoPadre.GetNodeCount(False) - 1).Checked = (Mid$(stModulos, inAcceso, 1) = "S")
             ElseIf rst.Item("Nivel") > byNivel Then
-                AgregaHijos(NodoPadre.Nodes(NodoPadre.GetNodeCount(False) - 1), byNivel + 1, rst, stModulos)
+                If Not AgregaHijos(NodoPadre.Nodes(NodoPadre.GetNodeCount(False) - 1), byNivel + 1, rst, stModulos) Then Return False
+                Continue While
             End If
-            If Not rst.Read Then Exit While
+            If Not rst.Read Then Return False
         End While
-    End Sub
+        Return True
+    End Function
 
     Private Sub MarcaDesmarcaHijos(ByVal NodoPadre As TreeNode, ByVal blValor As Boolean)
         Dim inMaxHijo As Short
@@ -88,7 +91,8 @@ Public Class clsDeModulos
                     'CONFIGURACION GENERAL DE LOS MODULOS:
                     'Cargando la estructura de Módulos:
 
-                    While rstDatos.Read
+                    Dim blHayRenglon As Boolean = rstDatos.Read
+                    While blHayRenglon
                         If rstDatos.Item("Nivel") = 1 Then
                             'Se trata del Nivel 1: Sección, que debe mostrar las subsecciones.
                             'Entonces revisamos cuál es el acceso del sistema para el módulo
@@ -100,9 +104,10 @@ Public Class clsDeModulos
                             ' attach under.
                             .Nodes(inContador).Tag = n
                             .Nodes(inContador).Checked = (Mid$(stListaModulos, n, 1) = "S")
+                            blHayRenglon = rstDatos.Read
                         Else
                             'Si es un hijo o un nieto, no aumenta el indice
-                            AgregaHijos(.Nodes(inContador), rstDatos.Item("Nivel"), rstDatos, stListaModulos)
+                            blHayRenglon = AgregaHijos(.Nodes(inContador), rstDatos.Item("Nivel"), rstDatos, stListaModulos)
                         End If
                     End While
                     .ExpandAll()

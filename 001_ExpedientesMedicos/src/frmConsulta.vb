@@ -109,7 +109,7 @@ Public Class frmConsulta
             .ColAlignment(0) = 1
 
             .ColWidth(1) = 2000
-            .ColAlignment(0) = 1
+            .ColAlignment(1) = 1
             .TextMatrix(0, 1) = "Clave"
 
             .ColWidth(2) = 6000
@@ -258,6 +258,8 @@ Public Class frmConsulta
 
                     If IsDate(.Item("FechaNacimiento")) Then
                         mkeFecha.Text = CStr(.Item("FechaNacimiento"))
+                    Else
+                        mkeFecha.Text = mkeFecha.Tag
                     End If
 
                     ' Any value other than "M" shows as female.
@@ -299,6 +301,8 @@ Public Class frmConsulta
                 ' The notes are linked by Clave, not by Id.
                 If AbrirDataRow(drw, "textosclientes WHERE Clave='" + TextoSQL(CStr(drwCliente.Item("Clave"))) + "' LIMIT 1", , True) = 0 Then
                     txtFicha.Text = drw.Item("Notas")
+                Else
+                    txtFicha.Text = Space(0)
                 End If
 
                 TabPage2.Parent = TabControl
@@ -633,6 +637,8 @@ Public Class frmConsulta
                         End If
                     End With
                 End If
+                odrMax.Close()
+                CierraConexion(cApp.cnnNube)
 
                 ' Only a new patient returns the screen to lookup, so the name must be accepted
                 ' again to start a visit.

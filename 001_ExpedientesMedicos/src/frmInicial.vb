@@ -25,9 +25,8 @@ Public Class frmInicial
         If ClaveFarmacia <> cApp.cClaveFarmacia Then deIni.EscribeIni("Identificación farmacia", "Clave", cApp.cClaveFarmacia, cApp.cElINI)
 
         ' The loop is left only after the server connection and the database open both succeed, so
-        ' this function returns True whenever it returns. When the server connection fails, the
-        ' connection dialog lets the user change the settings, which are read again on the next
-        ' pass.
+        ' this function returns True whenever it returns. When either fails, the connection dialog
+        ' lets the user change the settings, which are read again on the next pass.
         Do While True
             deNube.cPuerto = CInt(deIni.LeerInicialesDelIni(tcADOnube, "Puerto", 3306.ToString, cApp.cElINI))
 
@@ -49,6 +48,8 @@ Public Class frmInicial
                 deNube.EjecutarSQL(deNube, "CREATE DATABASE IF NOT EXISTS `" & Replace(deNube.cMiBase, "`", "``") & "`", False)
 
                 If Not AbrirBDnube(False) Then
+                    frmConexionNube.blEntrando = True
+                    frmConexionNube.ShowDialog()
                     GoTo DeNuevo
                 End If
                 lbConectoNube = True
@@ -97,8 +98,8 @@ DeNuevo:
 
         cApp.VersionPrograma = "   v " & My.Application.Info.Version.Major & "." & _
                                          My.Application.Info.Version.Minor & "." & _
-                                         My.Application.Info.Version.Revision & "." & _
-                                         My.Application.Info.Version.Build
+                                         My.Application.Info.Version.Build & "." & _
+                                         My.Application.Info.Version.Revision
 
         cApp.VesionTablas = 1
         cApp.cFormatoFechaEd = "dd/MM/yy"
