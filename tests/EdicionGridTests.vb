@@ -9,15 +9,16 @@ Public Class FormaDeReja
     Public Edicion As New pelmeDex.EdicionGrid
     Public Suprimidos As New List(Of Integer)
     Public Validados As New List(Of String)
+    Public Editados As New List(Of String)
 
     Public Sub New()
         Controls.Add(Reja)
         Reja.Cols = 5
         Edicion.frmVentana = Me
         Edicion.FlexGrid = Reja
-        Edicion.AgregaColumna(1, 0, "!", 10, "", "", "Valida", "Ayuda")
+        Edicion.AgregaColumna(1, 0, "!", 10, "", "", "Valida", "Ayuda", "", 0, "Editado")
         Edicion.AgregaColumna(2, 1, "", 0, "dd/MM/yyyy", "00/00/0000", "Valida", "", "", 0, "", "dd/MMM/yyyy")
-        Edicion.AgregaColumna(3, 2, "", 0, "", "", "", "", "Llena")
+        Edicion.AgregaColumna(3, 2, "!", 0, "", "", "", "", "Llena")
         Edicion.AgregaColumna(4, 3, "1")
         Show()
     End Sub
@@ -26,6 +27,10 @@ Public Class FormaDeReja
         Validados.Add(stTexto & "@" & inC)
         Return stTexto <> "Z"
     End Function
+
+    Public Sub Editado(ByVal lnR As Integer, ByVal inC As Integer)
+        Editados.Add(lnR & "," & inC)
+    End Sub
 
     Public Function Ayuda() As String
         Return "AYUDA"
@@ -57,6 +62,9 @@ Public Class EdicionGridTests
         frm.Reja.Col = 1
         Caracter(frm.Reja, "z"c)
         Assert.Equal("Z", frm.Editor.Text)
+        frm.Reja.Focus()
+        Application.DoEvents()
+        Assert.Equal("", frm.Reja.TextMatrix(1, 1))
         Caracter(frm.Editor, ChrW(13))
         Assert.True(frm.Editor.Visible)
         Assert.Equal("", frm.Reja.TextMatrix(1, 1))
@@ -71,6 +79,7 @@ Public Class EdicionGridTests
         Caracter(frm.Reja, "a"c)
         Caracter(frm.Editor, ChrW(13))
         Assert.Equal("A", frm.Reja.TextMatrix(1, 1))
+        Assert.Equal({"1,1"}, frm.Editados)
         Assert.Equal("1", frm.Reja.TextMatrix(1, 0))
         Assert.Equal(2, frm.Reja.Col)
         frm.Close()
@@ -96,6 +105,7 @@ Public Class EdicionGridTests
         Assert.Same(cmbLista, frm.ActiveControl)
         Assert.Equal({"15/12/2026@2"}, frm.Validados)
         Assert.Equal(2, cmbLista.Items.Count)
+        Assert.Equal("V"c, Caracter(cmbLista, "v"c).KeyChar)
         frm.Edicion.CambioAutomatico = False
         cmbLista.Text = "VERDE"
         Caracter(cmbLista, ChrW(13))

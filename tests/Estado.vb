@@ -84,9 +84,10 @@ Friend Module Estado
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {New KeyEventArgs(kcTecla)})
     End Sub
 
-    Friend Sub Caracter(ByVal ctl As Control, ByVal chTecla As Char)
-        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {New KeyPressEventArgs(chTecla)})
-    End Sub
+    Friend Function Caracter(ByVal ctl As Control, ByVal chTecla As Char) As KeyPressEventArgs
+        Caracter = New KeyPressEventArgs(chTecla)
+        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {Caracter})
+    End Function
 
     ''' <summary>
     ''' Answers a question box with the given button.

@@ -417,7 +417,7 @@ Public Class BasesDD
 			stTipo = UCase(dr.Item("Tipo").ToString)
 			cm.Parameters.Clear()
 
-			If stTipo = "C" Or stTipo = "B" Then
+			If stTipo = "C" Or stTipo = "B" Or stTipo = "S" Or stTipo = "T" Then
 				'Caracter
 				sSql += "?"
 				cm.Parameters.AddWithValue("Contenido", vValor & Space(0))
@@ -466,6 +466,7 @@ Public Class BasesDD
 				Exit While
 			End If
 		End While
+		dr.Close()
 
 		HayBaseDD = resu
 	End Function
@@ -483,6 +484,7 @@ Public Class BasesDD
 				Exit While
 			End If
 		End While
+		dr.Close()
 		HayTabla = resu
 	End Function
 
@@ -500,13 +502,13 @@ Public Class BasesDD
 			cm.Parameters.Clear()
 			sSql = "Insert into " & stTabla & " (Dato,Contenido,Tipo,Comentario) Values(?,"
 			cm.Parameters.AddWithValue("Dato", sDato.ToUpper)
-			If stTipo.ToUpper = "C" Or stTipo = "B" Then
+			If stTipo.ToUpper = "C" Or stTipo.ToUpper = "B" Or stTipo.ToUpper = "S" Or stTipo.ToUpper = "T" Then
 				sSql += "?"
 				cm.Parameters.AddWithValue("Contenido", vValor & Space(0))
 			ElseIf stTipo.ToUpper = "N" Then
 				sSql += "?"
 				cm.Parameters.AddWithValue("Contenido", CStr(vValor))
-			ElseIf stTipo.ToUpper = "F" Or stTipo = "D" Then
+			ElseIf stTipo.ToUpper = "F" Or stTipo.ToUpper = "D" Then
 				If IsDate(vValor) Then
 					sSql = sSql & "'" & Format(vValor, "yyyy-MM-dd") & "'"
 				Else

@@ -93,17 +93,21 @@ Public Class DeINIs
     End Function
     ''' <summary>
     ''' Reads a key and, when it is empty or missing, writes the default and reads again. An empty
-    ''' default ends the loop with an empty result. The arguments are ByVal here, so the cleanup in
-    ''' LeeIni does not alter the caller's strings.
+    ''' default ends the loop with an empty result, and a default that still reads back empty (a
+    ''' file that can't be written, blanks, the marker '') is returned as it is. The arguments are
+    ''' ByVal here, so the cleanup in LeeIni does not alter the caller's strings.
     ''' </summary>
     Public Function LeerInicialesDelIni(ByVal stSeccion As String, ByVal stDato As String, ByVal stDefault As String, ByVal stArchivoIni As String) As String
         ' lee una llave de los datos del archivo ini
         ' si no lo encuentra la graba con el valor por defecto
         Dim stValor As String
+        Dim blEscrito As Boolean = False
         Do
             stValor = LeeIni(stSeccion, stDato, stArchivoIni)
             If stValor <> Space(0) Then Exit Do
+            If blEscrito Then Return stDefault
             EscribeIni(stSeccion, stDato, stDefault, stArchivoIni)
+            blEscrito = True
             ' un valor por defecto vacio se lee siempre vacio
             If stDefault = Space(0) Then Exit Do
         Loop

@@ -62,6 +62,7 @@ Public Class DelRegistro
 
         Try
             stSubLlaves = rgrKeys.GetSubKeyNames()
+            rgrKeys.Close()
             ' Subkeys are checked in the order returned. The first one whose "Ruta" matches
             ' stRutaPrograma, ignoring case, wins, and its full path under LOCAL_MACHINE is
             ' returned.
@@ -77,6 +78,8 @@ Public Class DelRegistro
                         Return p0wSubllave
                     End If
                 Catch ex As Exception
+                Finally
+                    If rgrSubKey IsNot Nothing Then rgrSubKey.Close()
                 End Try
             Next
         Catch ex As Exception
@@ -98,6 +101,8 @@ Public Class DelRegistro
             Try
                 DatosP0W = rgrKeys.GetValue(stDato).ToString
             Catch ex As Exception
+            Finally
+                If rgrKeys IsNot Nothing Then rgrKeys.Close()
             End Try
         End If
     End Function

@@ -142,7 +142,7 @@ Public Class EdicionGrid
 		If KeyAscii = 0 Then eventArgs.Handled = True
 	End Sub
 	
-	Private Sub txtCelda_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtCelda.Leave
+	Private Sub txtCelda_Validated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtCelda.Validated
 		PasarTextoAlaReja(False, txtCelda, txtCelda.Text)
 	End Sub
 	
@@ -184,16 +184,17 @@ Public Class EdicionGrid
 			
 		Else
 			ctls.jlEnter(eventArgs, xCol.Plantilla)
-			If Asc(eventArgs.KeyChar) = 27 Then KeyAscii = 0
+			KeyAscii = Asc(eventArgs.KeyChar)
+			If KeyAscii = 27 Then KeyAscii = 0
 		End If
 		ctls = Nothing
-		' Writing back the key read on entry undoes any other change jlEnter made to KeyChar. Only
-		' a change to 27 is kept, by swallowing the key.
+		' KeyChar gets the key as jlEnter left it; a key that the template rejects (27) is
+		' swallowed.
 		eventArgs.KeyChar = Chr(KeyAscii)
 		If KeyAscii = 0 Then eventArgs.Handled = True
 	End Sub
 	
-	Private Sub cmbCelda_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbCelda.Leave
+	Private Sub cmbCelda_Validated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbCelda.Validated
 		PasarTextoAlaReja(False, cmbCelda, cmbCelda.Text)
 	End Sub
 	
@@ -238,14 +239,16 @@ Public Class EdicionGrid
 			PasarTextoAlaReja(False, mkeCelda, mkeCelda.Text)
 		Else
 			ctls.jlEnter(eventArgs, xCol.Plantilla)
+			KeyAscii = Asc(eventArgs.KeyChar)
+			If KeyAscii = 27 Then KeyAscii = 0
 		End If
 		ctls = Nothing
-		' As in the combo, KeyChar is reset after jlEnter to the key read on entry.
+		' As in the combo, KeyChar gets the key as jlEnter left it.
 		eventArgs.KeyChar = Chr(KeyAscii)
 		If KeyAscii = 0 Then eventArgs.Handled = True
 	End Sub
 	
-	Private Sub mkeCelda_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mkeCelda.Leave
+	Private Sub mkeCelda_Validated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mkeCelda.Validated
 		PasarTextoAlaReja(False, mkeCelda, mkeCelda.Text)
 	End Sub
 	
@@ -433,9 +436,11 @@ Public Class EdicionGrid
 			If xCol.DespuesDeEditar <> Space(0) Then
 				CallByName(mvarFrm, xCol.DespuesDeEditar, VbMethod, mfgGrid.Row, mfgGrid.Col)
 			End If
+			' Stored once: the box's Validated, when the grid takes the focus below, only hides it.
+			blPasarAlaReja = False
 		End If
 		' The column change happens only after the text is stored and the box hidden. The grid takes
-		' the focus first, since Mono leaves it on a hidden box: the box's Leave and Validating then
+		' the focus first, since Mono leaves it on a hidden box: the box's Validating and Validated then
 		' run for its own cell, before the next editor opens.
 		cntControl.Visible = False
 		mfgGrid.Focus()
