@@ -15,7 +15,7 @@ Public Class DelRegistro
     ''' <summary>
     ''' Base key under LOCAL_MACHINE whose subkeys BuscarRegistroP0W searches.
     ''' </summary>
-    Dim stRutozky As String = "SOFTWARE\Dicom"
+    Dim stLlaveBase As String = "SOFTWARE\Dicom"
     Dim p0wSubllave As String
     ''' <summary>
     ''' Sub llave p0w del registro
@@ -58,7 +58,7 @@ Public Class DelRegistro
 
         ' OpenSubKey returns Nothing when the key is missing. GetSubKeyNames then throws, and the
         ' outer Catch ends the search with an empty result.
-        rgrKeys = Registry.LocalMachine.OpenSubKey(stRutozky)
+        rgrKeys = Registry.LocalMachine.OpenSubKey(stLlaveBase)
 
         Try
             stSubLlaves = rgrKeys.GetSubKeyNames()
@@ -67,7 +67,7 @@ Public Class DelRegistro
             ' stRutaPrograma, ignoring case, wins, and its full path under LOCAL_MACHINE is
             ' returned.
             For i = 0 To UBound(stSubLlaves)
-                stLlavDatosP0w = stRutozky & "\" & stSubLlaves(i)
+                stLlavDatosP0w = stLlaveBase & "\" & stSubLlaves(i)
                 rgrSubKey = Registry.LocalMachine.OpenSubKey(stLlavDatosP0w)
                 Try
                     ' A subkey without "Ruta" yields Nothing, so ToString throws and the inner

@@ -70,7 +70,7 @@ Public Class EdicionGrid
 		TwipsPPY = CInt(Microsoft.VisualBasic.Compatibility.VB6.Support.TwipsPerPixelY())
 	End Function
 	
-	Private Sub EliminaSplash(ByRef inTecla As Short)
+	Private Sub EliminaDiagonalInvertida(ByRef inTecla As Short)
 		If Chr(inTecla) = "\" Then
 			inTecla = 0
 		End If
@@ -91,10 +91,10 @@ Public Class EdicionGrid
 		Select Case stPlantilla
 			Case "!"
 				inTecla = Asc(UCase(Chr(inTecla)))
-				EliminaSplash(inTecla)
+				EliminaDiagonalInvertida(inTecla)
 			Case "¡"
 				inTecla = Asc(LCase(Chr(inTecla)))
-				EliminaSplash(inTecla)
+				EliminaDiagonalInvertida(inTecla)
 			Case "9"
 				' This allows Enter, Backspace, '.', '-' and digits. "T" below drops '-' and adds
 				' ':' (58).
@@ -843,19 +843,19 @@ Public Class EdicionGrid
 			' row number.
 			SiNumera()
 			
-			Dim blEsVieja As Boolean
-			blEsVieja = False
+			Dim blHayColumna As Boolean
+			blHayColumna = False
 			
 			' This loop assigns the field xCol itself. Every later step of the edit reads the
 			' column left here: the template, validator, formats, DespuesDeEditar and
 			' CambiarDeColumna. It must stay the field, not a local.
 			For	Each xCol In clnColumnas
 				If xCol.Columna = byCol Then
-					blEsVieja = True
+					blHayColumna = True
 					Exit For
 				End If
 			Next xCol
-			If Not blEsVieja Then Exit Sub
+			If Not blHayColumna Then Exit Sub
 			
 			' No other column of a row can be edited until its principal column has text.
 			If Not mvarColumnaPrincipal = -1 And Not mvarColumnaPrincipal = byCol Then

@@ -19,59 +19,59 @@ Module SuModulo
 
 
     'ENCRIPTA O DESENCRIPTA EL DATO CON EL PASSWORD
-    Public Function DEncriptar(ByVal GROSER As String, ByVal ENCP As Boolean) As String
+    Public Function DEncriptar(ByVal stTexto As String, ByVal blEncriptar As Boolean) As String
         Dim Posicion As Short
         Dim Veces As Short
-        Dim Respuesta As String
-        Dim ALetra As String
-        Dim CUANTO As Short
+        Dim stLetra As String
+        Dim stResultado As String
+        Dim inLongitud As Short
 
         Veces = 1
-        ALetra = Space(0)
-        GROSER = Trim(GROSER)
-        CUANTO = Len(GROSER)
-        For Posicion = 1 To CUANTO
+        stResultado = Space(0)
+        stTexto = Trim(stTexto)
+        inLongitud = Len(stTexto)
+        For Posicion = 1 To inLongitud
             If Veces > 4 Then
                 Veces = 1
             End If
-            Respuesta = Mid(GROSER, Posicion, 1)
-            If ENCP Then
+            stLetra = Mid(stTexto, Posicion, 1)
+            If blEncriptar Then
                 Select Case Veces
                     Case 1
-                        ALetra = ALetra & Chr(Asc(Respuesta) + 27)
+                        stResultado = stResultado & Chr(Asc(stLetra) + 27)
                     Case 2
-                        ALetra = ALetra & Chr(Asc(Respuesta) + 18)
+                        stResultado = stResultado & Chr(Asc(stLetra) + 18)
                     Case 3
-                        ALetra = ALetra & Chr(Asc(Respuesta) + 6)
+                        stResultado = stResultado & Chr(Asc(stLetra) + 6)
                     Case Else
-                        ALetra = ALetra & Chr(Asc(Respuesta) + 12)
+                        stResultado = stResultado & Chr(Asc(stLetra) + 12)
                 End Select
             Else
                 Select Case Veces
                     Case 1
-                        ALetra = ALetra & Chr(Asc(Respuesta) - 27)
+                        stResultado = stResultado & Chr(Asc(stLetra) - 27)
                     Case 2
-                        ALetra = ALetra & Chr(Asc(Respuesta) - 18)
+                        stResultado = stResultado & Chr(Asc(stLetra) - 18)
                     Case 3
-                        ALetra = ALetra & Chr(Asc(Respuesta) - 6)
+                        stResultado = stResultado & Chr(Asc(stLetra) - 6)
                     Case Else
-                        ALetra = ALetra & Chr(Asc(Respuesta) - 12)
+                        stResultado = stResultado & Chr(Asc(stLetra) - 12)
                 End Select
             End If
             Veces = Veces + 1
         Next
 
-        Return ALetra
+        Return stResultado
 
     End Function
 
     Public Function jlVal_(ByVal stCantidad As String) As Double
-        Dim DON_RATON As String
-        DON_RATON = Replace(stCantidad, "$", Space(0))
-        DON_RATON = Replace(DON_RATON, ",", Space(0))
-        DON_RATON = Replace(DON_RATON, Space(1), Space(0))
+        Dim stNumero As String
+        stNumero = Replace(stCantidad, "$", Space(0))
+        stNumero = Replace(stNumero, ",", Space(0))
+        stNumero = Replace(stNumero, Space(1), Space(0))
 
-        Return Val(DON_RATON)
+        Return Val(stNumero)
     End Function
 
     Public Function HayArchivo_(ByVal Archivo As String) As Boolean
