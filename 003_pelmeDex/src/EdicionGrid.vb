@@ -84,7 +84,7 @@ Public Class EdicionGrid
 	Private Sub AplicarPlantilla(ByVal stPlantilla As String, ByRef inTecla As Short)
 		' A single quote becomes a double quote before any template check, so under "9" or "T" it
 		' then beeps.
-		If CStr(Chr(inTecla)) = "'" Then
+		If Chr(inTecla) = "'" Then
 			inTecla = Asc("""")
 		End If
 		
@@ -320,7 +320,7 @@ Public Class EdicionGrid
 							mfgGrid.Focus()
 						End If
 					Else
-						CallByName(mvarFrm, CStr(mvarSuprimeLinea), VbMethod, mfgGrid.Row)
+						CallByName(mvarFrm, mvarSuprimeLinea, VbMethod, mfgGrid.Row)
 					End If
 				End If
 			Else
@@ -373,21 +373,18 @@ Public Class EdicionGrid
 	
 	Private Sub LasDeKeyDown(ByRef KeyCode As Short, ByRef Shift As Short, ByRef stContenido As String, ByRef blEsFecha As Boolean, ByRef cntObj As System.Windows.Forms.Control)
 		If Shift = 0 Then
-			Dim bNuA As Short
 			If KeyCode = System.Windows.Forms.Keys.Up Then
 				' Row 0 is the header, so Up on row 1 and Down on the last row only beep.
 				If mfgGrid.Row = 1 Then
 					Beep()
 				Else
-					bNuA = -1
-					CambiarDeRenglon(stContenido, blEsFecha, cntObj, bNuA)
+					CambiarDeRenglon(stContenido, blEsFecha, cntObj, -1)
 				End If
 			ElseIf KeyCode = System.Windows.Forms.Keys.Down Then 
 				If mfgGrid.Row = mfgGrid.Rows - 1 Then
 					Beep()
 				Else
-					bNuA = 1
-					CambiarDeRenglon(stContenido, blEsFecha, cntObj, bNuA)
+					CambiarDeRenglon(stContenido, blEsFecha, cntObj, 1)
 				End If
 			End If
 		ElseIf Shift = 1 Then 
