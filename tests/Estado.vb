@@ -15,7 +15,7 @@ Friend Module Estado
         objAjustes("ServidorPlugins") = "127.0.0.1"
         cApp.cElINI = IniDePrueba()
         cApp.cNumeroPlugIn = 57
-        cApp.VesionTablas = 1
+        cApp.VersionTablas = 1
         cApp.cFormatoFechaEd = "dd/MM/yy"
         cApp.cFormatoFechaLe = "dd/MMM/yyyy"
         cApp.cMascaraFecha = "00/00/0000"

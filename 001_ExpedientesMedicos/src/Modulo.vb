@@ -9,7 +9,7 @@ Module Modulo
         Dim VersionPrograma As String
         Dim cnnBdD As System.Data.Odbc.OdbcConnection
         Dim cnnNube As System.Data.Odbc.OdbcConnection
-        Dim VesionTablas As Byte
+        Dim VersionTablas As Byte
 
         Dim cClaveFarmacia As String
         Dim cFormatoFechaEd As String  'formato extendido (FECHA COMPLETA)
@@ -117,10 +117,10 @@ Module Modulo
                 ' cRutaRPTs must end with a path separator, because the name is appended directly.
                 ' FileMode.Create overwrites an existing copy.
                 Dim stRuta As String : stRuta = cApp.cRutaRPTs & stArchivo
-                Dim dz As New System.IO.FileStream(stRuta, System.IO.FileMode.Create, System.IO.FileAccess.Write)
-                dz.Write(Contenido, 0, lgTamaño)
-                dz.Close()
-                dz = Nothing
+                Dim fsArchivo As New System.IO.FileStream(stRuta, System.IO.FileMode.Create, System.IO.FileAccess.Write)
+                fsArchivo.Write(Contenido, 0, lgTamaño)
+                fsArchivo.Close()
+                fsArchivo = Nothing
                 comandB = Nothing
                 dtsDatos = Nothing
                 Adaptador = Nothing
@@ -179,17 +179,17 @@ Module Modulo
 
     Public Sub GrabaCoordenadas(ByVal frm As Form)
         Dim deIni As New DeINIs
-        Dim stValor As Byte = 0
-        stValor = frm.WindowState
+        Dim byEstatus As Byte = 0
+        byEstatus = frm.WindowState
         ' A minimized window reports placeholder coordinates, so it is restored first and the
         ' stored state is never Minimized.
-        If stValor = FormWindowState.Minimized Then
-            stValor = FormWindowState.Normal
-            frm.WindowState = stValor
+        If byEstatus = FormWindowState.Minimized Then
+            byEstatus = FormWindowState.Normal
+            frm.WindowState = byEstatus
         End If
         deIni.EscribeIni(frm.Name, "Izquierda", frm.Left, cApp.cElINI)
         deIni.EscribeIni(frm.Name, "Arriba", frm.Top, cApp.cElINI)
-        deIni.EscribeIni(frm.Name, "Estatus", stValor, cApp.cElINI)
+        deIni.EscribeIni(frm.Name, "Estatus", byEstatus, cApp.cElINI)
         deIni.EscribeIni(frm.Name, "Anchura", frm.Width, cApp.cElINI)
         deIni.EscribeIni(frm.Name, "Altura", frm.Height, cApp.cElINI)
         deIni = Nothing
@@ -212,7 +212,7 @@ Module Modulo
     End Sub
     Public Sub LeerCoordenadas(ByVal frm As Form)
         Dim deIni As New DeINIs
-        Dim stEstatus As Byte = 0
+        Dim byEstatus As Byte = 0
 
         frm.Icon = frmInicial.Icon
 
@@ -221,9 +221,9 @@ Module Modulo
         frm.Left = deIni.LeerInicialesDelIni(frm.Name, "Izquierda", "0", cApp.cElINI)
         frm.Top = deIni.LeerInicialesDelIni(frm.Name, "Arriba", "0", cApp.cElINI)
         ' A form is never reopened minimized, even if the INI file says so.
-        stEstatus = deIni.LeerInicialesDelIni(frm.Name, "Estatus", FormWindowState.Normal, cApp.cElINI)
-        If stEstatus = FormWindowState.Minimized Then stEstatus = FormWindowState.Normal
-        frm.WindowState = stEstatus
+        byEstatus = deIni.LeerInicialesDelIni(frm.Name, "Estatus", FormWindowState.Normal, cApp.cElINI)
+        If byEstatus = FormWindowState.Minimized Then byEstatus = FormWindowState.Normal
+        frm.WindowState = byEstatus
         ' When there is no entry, the designer size is kept.
         frm.Width = deIni.LeerInicialesDelIni(frm.Name, "Anchura", frm.Width, cApp.cElINI)
         frm.Height = deIni.LeerInicialesDelIni(frm.Name, "Altura", frm.Height, cApp.cElINI)

@@ -4,7 +4,7 @@ Public Class abcUsuarios
     Private blEntrando As Boolean 'Para controlar el evento activate el foco inicial
     Private lnId As Long 'Cód. del usuario
     Private stModulos As String 'Módulos a los que tendrá acceso o le son revocados
-    Private stPassword As String 'l password del usuario
+    Private stPassword As String 'El password del usuario
     Private deMods As New clsDeModulos 'Inicialización del objeto
 
     Private Sub abcUsuarios_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
@@ -22,11 +22,11 @@ Public Class abcUsuarios
         Modulo.GrabaCoordenadas(Me)
     End Sub
     Private Sub abcUsuarios_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim Z As TabPage
+        Dim tpaActual As TabPage
         blEntrando = True
         Modulo.LeerCoordenadas(Me)
-        For Each Z In TabControl1.TabPages
-            Z.BackColor = frmInicial.MenuStrip.BackColor
+        For Each tpaActual In TabControl1.TabPages
+            tpaActual.BackColor = frmInicial.MenuStrip.BackColor
         Next
     End Sub
     Private Function TextoSQL(ByVal stTexto As String) As String
@@ -187,26 +187,26 @@ Public Class abcUsuarios
         Inicia()
     End Sub
     Private Sub cmdGrabar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdGrabar.Click
-        Dim bl As Boolean
-        bl = True
+        Dim blGraba As Boolean
+        blGraba = True
         If txtPass3.Visible = True Then 'Validamos que si cambio la clave esta sea igual
             If txtPass3.Text.Trim <> txtPass2.Text.Trim Then
                 MsgBox("La confirmación de contraseña es diferente", MsgBoxStyle.Critical, "Alerta")
                 txtPass3.Focus()
-                bl = False
+                blGraba = False
             End If
         End If
-        If bl Then
+        If blGraba Then
             If lnId = 0 Then
-                bl = Modulo.Accede(AccesoA.Crear, False)
+                blGraba = Modulo.Accede(AccesoA.Crear, False)
             Else
-                bl = Modulo.Accede(AccesoA.Editar, False)
+                blGraba = Modulo.Accede(AccesoA.Editar, False)
             End If
         End If
-        If bl Then
+        If blGraba Then
             If Modulo.SiOno("Confirme si desea grabar los datos del usuario", "Grabar usuario", True) = True Then
                 If AbrirBDnube(True) Then
-                    Dim str As String
+                    Dim stSinAccesos As String
                     With deNube
                         .AgregaCampo("Usuario", "Encode('" + TextoSQL(txtUsuario.Text) + "','963')", Space(0))
                         .AgregaCampo("Nombre", "Encode('" + TextoSQL(txtNombre.Text) + "','369')", Space(0))
@@ -216,8 +216,8 @@ Public Class abcUsuarios
                         .AgregaCampo("Cedula", "Encode('" + TextoSQL(txtCedula.Text) + "','396')", Space(0))
 
                         If lnId = 0 Then
-                            str = New String("N", 500) 'Agregamos la cadena de modulos
-                            .AgregaCampo("Modulos", "Encode('" + str + "','936')", Space(0))
+                            stSinAccesos = New String("N", 500) 'Agregamos la cadena de modulos
+                            .AgregaCampo("Modulos", "Encode('" + stSinAccesos + "','936')", Space(0))
                             .AgregarRegistro(cApp.cnnNube, "usuarios")
                         Else
                             .ActualizarRegistro(cApp.cnnNube, "usuarios", "Id=" + lnId.ToString)

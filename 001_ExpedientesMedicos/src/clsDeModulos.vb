@@ -36,7 +36,7 @@ Public Class clsDeModulos
             End If
         Next
     End Sub
-    Private Sub MarcarDescarcar(ByVal Nodo As TreeNode, ByVal blValor As Boolean)
+    Private Sub MarcarDesmarcar(ByVal Nodo As TreeNode, ByVal blValor As Boolean)
         If Nodo.GetNodeCount(False) > 0 Then
             MarcaDesmarcaHijos(Nodo, blValor)
         End If
@@ -79,7 +79,7 @@ Public Class clsDeModulos
         Dim rstDatos As System.Data.Odbc.OdbcDataReader
 
         Dim trvEstMods As TreeView
-        Dim n As Short
+        Dim inAcceso As Short
 
         With trvAccesos
             If AbrirBDnube Then
@@ -96,14 +96,14 @@ Public Class clsDeModulos
                         If rstDatos.Item("Nivel") = 1 Then
                             'Se trata del Nivel 1: Sección, que debe mostrar las subsecciones.
                             'Entonces revisamos cuál es el acceso del sistema para el módulo
-                            n = Val(rstDatos.Item("Acceso"))   'Para que lo vaya leyendo en cada registro
+                            inAcceso = Val(rstDatos.Item("Acceso"))   'Para que lo vaya leyendo en cada registro
                             'Agregando las "SECCIONES":
                             inContador += 1
                             .Nodes.Add(rstDatos.Item("Nombre"))
                             ' inContador tracks the last root added, which later deeper rows
                             ' attach under.
-                            .Nodes(inContador).Tag = n
-                            .Nodes(inContador).Checked = (Mid$(stListaModulos, n, 1) = "S")
+                            .Nodes(inContador).Tag = inAcceso
+                            .Nodes(inContador).Checked = (Mid$(stListaModulos, inAcceso, 1) = "S")
                             blHayRenglon = rstDatos.Read
                         Else
                             'Si es un hijo o un nieto, no aumenta el indice
@@ -123,9 +123,9 @@ Public Class clsDeModulos
         ' with a beep, and that revert re-enters here through the unchecked branch.
         If e.Node.Checked Then
             If e.Node.Parent Is Nothing Then
-                MarcarDescarcar(e.Node, True)
+                MarcarDesmarcar(e.Node, True)
             ElseIf e.Node.Parent.Checked Then
-                MarcarDescarcar(e.Node, True)
+                MarcarDesmarcar(e.Node, True)
             Else
                 Beep()
                 e.Node.Checked = False
@@ -133,7 +133,7 @@ Public Class clsDeModulos
         Else
             ' Unchecking cascades to all descendants. Checking cascades only when it is allowed
             ' above.
-            MarcarDescarcar(e.Node, False)
+            MarcarDesmarcar(e.Node, False)
         End If
     End Sub
 End Class

@@ -13,10 +13,10 @@ Public Class clsTablas
 
         If AbrirBDnube(True) Then
             byVersion = deNube.LeeDato("VersionTablas",cApp.cnnNube,"configuracion")
-            ' The stored version is only ever raised to cApp.VesionTablas, never lowered.
-            If byVersion < cApp.VesionTablas Then
+            ' The stored version is only ever raised to cApp.VersionTablas, never lowered.
+            If byVersion < cApp.VersionTablas Then
                 If AbrirBDnube(True) Then
-                    deNube.GrabaDato("VersionTablas",cApp.VesionTablas,cApp.cnnNube,"configuracion")
+                    deNube.GrabaDato("VersionTablas",cApp.VersionTablas,cApp.cnnNube,"configuracion")
                 End If
             End If
             CierraConexion(cApp.cnnNube)
@@ -177,8 +177,8 @@ Public Class clsTablas
                         .AgregaCampo("Cedula","Encode('CEDULA','396')",Space(0))
                         ' 500 "S" flags cover every Acceso code seeded above (001 to 007) and
                         ' leave room for more.
-                        Dim stSinAccesos As String = StrDup(500,"S")
-                        .AgregaCampo("Modulos","Encode('" & stSinAccesos & "','936')",Space(0))	'Todos los accesos
+                        Dim stTodosLosAccesos As String = StrDup(500,"S")
+                        .AgregaCampo("Modulos","Encode('" & stTodosLosAccesos & "','936')",Space(0))	'Todos los accesos
                         .AgregarRegistro(cApp.cnnNube,"usuarios")
                     End If
                 End If

@@ -72,11 +72,11 @@ Public Class frmBusqueda
         Dim fSQL As String, fSQLListo As String, stCampos As String
         Dim stTabla As String
         Dim stCampoOrden As String
-        Dim llAgregaCliente As Boolean
+        Dim blEnLaNube As Boolean
 
         Dim deIni As New pelmeDex.DeINIs
 
-        llAgregaCliente = True
+        blEnLaNube = True
         'Prepara la nueva búsqueda
         Dim stCaptado As String = txtBuscar.Text.Trim
         If byTabla=0 Then 'Clientes
@@ -87,7 +87,7 @@ Public Class frmBusqueda
             stCampoOrden = "Nombre"
         ElseIf byTabla=1 Then 'Medicamentos
             stSeccion = "Búsqueda medicamentos"
-            llAgregaCliente = False
+            blEnLaNube = False
             fSQL = "Descrip"
             stCampos = "Id,Descrip,Existencia,Precio1"
             stTabla = "productos"
@@ -118,10 +118,10 @@ Public Class frmBusqueda
         fSQLListo = stTabla & fSQLListo & " ORDER BY " & stCampoOrden
 
         dataLista = New Data.DataSet
-        Dim inCuantos As Short = AbrirDataSet(dataLista,fSQLListo,stCampos,llAgregaCliente)
+        Dim inRegresa As Short = AbrirDataSet(dataLista,fSQLListo,stCampos,blEnLaNube)
 
         ' A return of 0 is taken as success. Any other value clears the grid.
-        If inCuantos = 0 Then
+        If inRegresa = 0 Then
             Application.DoEvents()
             With DataGridView1
                 .DataSource = dataLista

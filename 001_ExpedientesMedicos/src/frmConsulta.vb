@@ -734,22 +734,22 @@ Public Class frmConsulta
                         Dim strClave As String
                         Dim strNombre As String
 
-                        strClave = Trim(.TextMatrix(intReng, 2))
+                        strNombre = Trim(.TextMatrix(intReng, 2))
                         ' The text in column 2 is passed to the search. The value returned goes
                         ' into column 1 and is used to look up Descrip for column 2.
-                        strNombre = BuscarProducto(strClave)
+                        strClave = BuscarProducto(strNombre)
 
-                        If CStr(strNombre) <> Space(0) Then
-                            If AbrirDataRow(drwReg, "productos WHERE Clave='" + TextoSQL(CStr(strNombre)) + "' LIMIT 1", "Descrip", False) = 0 Then
-                                strClave = CStr(drwReg(0))
+                        If strClave <> Space(0) Then
+                            If AbrirDataRow(drwReg, "productos WHERE Clave='" + TextoSQL(strClave) + "' LIMIT 1", "Descrip", False) = 0 Then
+                                strNombre = CStr(drwReg(0))
 
-                                .TextMatrix(.Row, bytCol) = strNombre
+                                .TextMatrix(.Row, bytCol) = strClave
 
                                 ' In FlexGrid, alignment 1 is left-center and 7 is right-center.
                                 .CellAlignment = 1
 
                                 .Col = 2
-                                .TextMatrix(.Row, 2) = strClave
+                                .TextMatrix(.Row, 2) = strNombre
 
                                 .CellAlignment = 1
 
@@ -807,7 +807,7 @@ Public Class frmConsulta
     ''' The typed indications reach hidden column 4 only when focus leaves the box. On Leave, since
     ''' Mono raises LostFocus only after the grid's Enter has refilled the box.
     ''' </summary>
-    Private Sub txtMedicina_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMedicina.Leave
+    Private Sub txtMedicina_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMedicina.Leave
         mhgMedicina.TextMatrix(mhgMedicina.Row, 4) = txtMedicina.Text
     End Sub
 

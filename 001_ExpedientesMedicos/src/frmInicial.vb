@@ -4,12 +4,12 @@ Public Class frmInicial
 #Region "Conecta a la nube"
 
     Private Function ConectaAlaNube() As Boolean
-        Dim tcADOnube As String
+        Dim stSeccionNube As String
         Dim deIni As pelmeDex.DeINIs
         Dim laCripto As pelmeDex.Criptografia
         Dim lbConectoNube As Boolean
 
-        tcADOnube = "Conexión a la nube"
+        stSeccionNube = "Conexión a la nube"
         deIni = New pelmeDex.DeINIs
         laCripto = New pelmeDex.Criptografia
         lbConectoNube = False
@@ -28,17 +28,17 @@ Public Class frmInicial
         ' this function returns True whenever it returns. When either fails, the connection dialog
         ' lets the user change the settings, which are read again on the next pass.
         Do While True
-            deNube.cPuerto = CInt(deIni.LeerInicialesDelIni(tcADOnube, "Puerto", 3306.ToString, cApp.cElINI))
+            deNube.cPuerto = CInt(deIni.LeerInicialesDelIni(stSeccionNube, "Puerto", 3306.ToString, cApp.cElINI))
 
             ' A missing key yields the encrypted marker as its default, which decrypts to "DATO
             ' VACIO" and is then turned into an empty password.
-            deNube.cPassword = laCripto.Desencripta(deIni.LeerInicialesDelIni(tcADOnube, "Contraseña", laCripto.Encripta("DATO VACIO"), cApp.cElINI))
+            deNube.cPassword = laCripto.Desencripta(deIni.LeerInicialesDelIni(stSeccionNube, "Contraseña", laCripto.Encripta("DATO VACIO"), cApp.cElINI))
             If deNube.cPassword = "DATO VACIO" Then deNube.cPassword = Space(0)
 
-            deNube.cUsuario = laCripto.Desencripta(deIni.LeerInicialesDelIni(tcADOnube, "Usuario", laCripto.Encripta("root"), cApp.cElINI))
-            deNube.cRuta = laCripto.Desencripta(deIni.LeerInicialesDelIni(tcADOnube, "Servidor", laCripto.Encripta("localhost"), cApp.cElINI))
+            deNube.cUsuario = laCripto.Desencripta(deIni.LeerInicialesDelIni(stSeccionNube, "Usuario", laCripto.Encripta("root"), cApp.cElINI))
+            deNube.cRuta = laCripto.Desencripta(deIni.LeerInicialesDelIni(stSeccionNube, "Servidor", laCripto.Encripta("localhost"), cApp.cElINI))
 
-            deNube.cMiBase = deIni.LeerInicialesDelIni(tcADOnube, "Base de datos a usar", "expedientespzp", cApp.cElINI)
+            deNube.cMiBase = deIni.LeerInicialesDelIni(stSeccionNube, "Base de datos a usar", "expedientespzp", cApp.cElINI)
 
             If deNube.AbrirConexion(cApp.cnnNube, deNube, False) Then
 
@@ -101,7 +101,7 @@ DeNuevo:
                                          My.Application.Info.Version.Build & "." & _
                                          My.Application.Info.Version.Revision
 
-        cApp.VesionTablas = 1
+        cApp.VersionTablas = 1
         cApp.cFormatoFechaEd = "dd/MM/yy"
         cApp.cFormatoFechaLe = "dd/MMM/yyyy"
         cApp.cMascaraFecha = "00/00/0000"
@@ -162,11 +162,11 @@ DeNuevo:
     End Sub
 
     Private Sub SiSubeAlgo()
-        Dim lasArA As pelmeDex.Archivos
+        Dim deArchivos As pelmeDex.Archivos
         Dim elArchivo As String
         Dim laRuta As String
 
-        lasArA = New pelmeDex.Archivos
+        deArchivos = New pelmeDex.Archivos
 
         laRuta = My.Application.Info.DirectoryPath
 
@@ -177,7 +177,7 @@ DeNuevo:
         'Este directorio es para los RPT++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
         cApp.cRutaRPTs = laRuta & "ParaRPTs"
 
-        If Not lasArA.HayCarpeta(cApp.cRutaRPTs) Then
+        If Not deArchivos.HayCarpeta(cApp.cRutaRPTs) Then
             MkDir(cApp.cRutaRPTs)
         End If
         ' The trailing backslash is added after the folder check, so file names can be appended
@@ -187,7 +187,7 @@ DeNuevo:
 
         laRuta = laRuta & "ParaSubir"
 
-        If Not lasArA.HayCarpeta(laRuta) Then
+        If Not deArchivos.HayCarpeta(laRuta) Then
             MkDir(laRuta)
         End If
 
@@ -200,11 +200,11 @@ DeNuevo:
         ' Dir returns an empty string when no files remain.
         Do While elArchivo <> Space(0)
             GuardarArchivo(laRuta & elArchivo)
-            lasArA.BorrarArchivo(laRuta & elArchivo).ToString()
+            deArchivos.BorrarArchivo(laRuta & elArchivo).ToString()
             elArchivo = Dir()
         Loop
 
-        lasArA = Nothing
+        deArchivos = Nothing
 
     End Sub
 
