@@ -62,7 +62,7 @@ Module Modulo
     ''' position of 0 or less makes Mid$ throw.
     ''' </summary>
     Public Function Accede(ByVal inModulo As Short, Optional ByVal blAvisarSiNoAccede As Boolean = False)
-        Accede = (Mid$(pbUsers.Modulos, inModulo, 1).ToUpper = "S".ToUpper)
+        Accede = (Mid$(pbUsers.Modulos, inModulo, 1).ToUpper = "S")
         If blAvisarSiNoAccede And Not Accede Then
             MsgBox("Sus atributos como usuario no le permiten entrar a este módulo, o realizar la acción requerida", MsgBoxStyle.Exclamation, "ALerta")
         End If
@@ -103,7 +103,6 @@ Module Modulo
     Public Sub ExtraerArchivo(ByVal stArchivo As String)
         If AbrirBDnube() Then
             Dim Adaptador As New System.Data.Odbc.OdbcDataAdapter
-            Dim comandB As New System.Data.Odbc.OdbcCommandBuilder
             Dim dtsDatos As New System.Data.DataSet
             Dim rwsDatos As System.Data.DataRow
             ' Backslashes and quotes are doubled so the name stays inside the SQL string literal.
@@ -121,7 +120,6 @@ Module Modulo
                 fsArchivo.Write(Contenido, 0, lgTamaño)
                 fsArchivo.Close()
                 fsArchivo = Nothing
-                comandB = Nothing
                 dtsDatos = Nothing
                 Adaptador = Nothing
             End If
@@ -248,9 +246,8 @@ Module Modulo
         System.Threading.Thread.Sleep(Milisegundos)
     End Sub
     Public Function SiOno(ByVal stPregunta As String, ByVal stTitulo As String, Optional ByVal blNoDefault As Boolean = True) As Boolean
-        ' 36 is YesNo (4) plus Question (32). DefaultButton2 makes "No" the default, and OkOnly
-        ' adds 0.
-        SiOno = (MsgBox(stPregunta, 36 + IIf(blNoDefault, MsgBoxStyle.DefaultButton2, MsgBoxStyle.OkOnly), stTitulo) = MsgBoxResult.Yes)
+        ' DefaultButton2 makes "No" the default, and OkOnly adds 0.
+        SiOno = (MsgBox(stPregunta, MsgBoxStyle.YesNo + MsgBoxStyle.Question + IIf(blNoDefault, MsgBoxStyle.DefaultButton2, MsgBoxStyle.OkOnly), stTitulo) = MsgBoxResult.Yes)
     End Function
     Public Sub Teclas(ByVal KeyCode As Integer)
         Dim cteclas As New pelmeDex.Controles

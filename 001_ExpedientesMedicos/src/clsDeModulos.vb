@@ -78,7 +78,6 @@ Public Class clsDeModulos
         Dim inContador As Short = -1
         Dim rstDatos As System.Data.Odbc.OdbcDataReader
 
-        Dim trvEstMods As TreeView
         Dim inAcceso As Short
 
         With trvAccesos
@@ -116,7 +115,6 @@ Public Class clsDeModulos
         End With
         ' Closed even when opening or the query failed.
         CierraConexion(cApp.cnnNube)
-        trvEstMods = Nothing
     End Sub
     Public Overloads Sub NodoCheck(ByVal e As System.Windows.Forms.TreeViewEventArgs, ByVal trvAccesos As TreeView, ByRef stListaModulos As String)
         ' A child can only be checked under a checked parent. Otherwise the change is reverted

@@ -659,7 +659,7 @@ Public Class frmConsulta
     ''' Replaces a typed single or double quote in the free-text boxes.
     ''' </summary>
     Private Sub NoComillas(ByVal e As System.Windows.Forms.KeyPressEventArgs)
-        If CStr(e.KeyChar) = "'" Or e.KeyChar = """" Then e.KeyChar = Space(0)
+        If e.KeyChar = "'" Or e.KeyChar = """" Then e.KeyChar = Space(0)
     End Sub
 
     Private Sub txtFicha_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtFicha.KeyPress
@@ -713,7 +713,7 @@ Public Class frmConsulta
 
             Select Case bytCol
                 Case 1
-                    If CShort(e.keyCode = Keys.Return) Or CShort(e.keyCode = Keys.F1) And e.shift Or CShort(e.keyCode = Keys.Insert) Then
+                    If e.keyCode = Keys.Return Or e.keyCode = Keys.F1 And e.shift <> 0 Or e.keyCode = Keys.Insert Then
                         If e.keyCode = Keys.Insert Then
                             ' Insert goes to the last row and appends a blank row only when that
                             ' row has a Clave, so the grid never ends in more than one blank row.

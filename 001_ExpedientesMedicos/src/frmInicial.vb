@@ -200,7 +200,7 @@ DeNuevo:
         ' Dir returns an empty string when no files remain.
         Do While elArchivo <> Space(0)
             GuardarArchivo(laRuta & elArchivo)
-            deArchivos.BorrarArchivo(laRuta & elArchivo).ToString()
+            deArchivos.BorrarArchivo(laRuta & elArchivo)
             elArchivo = Dir()
         Loop
 
