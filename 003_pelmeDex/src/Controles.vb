@@ -78,14 +78,14 @@ Public Class Controles
         mkeFecha.SelectAll()
     End Sub
     ''' <summary>
-    ''' Up (38) moves to the previous control with Shift+Tab and Down (40) to the next. Other codes
-    ''' are ignored.
+    ''' Up moves to the previous control with Shift+Tab and Down to the next. Other codes are
+    ''' ignored.
     ''' </summary>
     Public Sub Teclas(ByVal KeyCode As Integer)
         'Procesar teclas arriba y abajo mandandolas como tabs
-        If KeyCode = 38 Then
+        If KeyCode = Keys.Up Then
             SendKeys.Send("+{TAB}")
-        ElseIf KeyCode = 40 Then
+        ElseIf KeyCode = Keys.Down Then
             SendKeys.Send("{TAB}")
         End If
     End Sub

@@ -212,7 +212,7 @@ Public Class EdicionGrid
 		LasDeKeyDown(KeyCode, Shift, mkeCelda.Text, True, mkeCelda)
 		' Mono's masked box raises no KeyPress, so Enter and Escape go to it from here, and the
 		' KeyPress that Windows raises as well is suppressed.
-		If KeyCode = 13 Or KeyCode = 27 Then
+		If KeyCode = System.Windows.Forms.Keys.Enter Or KeyCode = System.Windows.Forms.Keys.Escape Then
 			eventArgs.SuppressKeyPress = True
 			mkeCelda_KeyPress(eventSender, New System.Windows.Forms.KeyPressEventArgs(Chr(KeyCode)))
 		End If
