@@ -500,25 +500,26 @@ Public Class BasesDD
 		dr = cm.ExecuteReader
 		If Not dr.Read Then
 			cm.Parameters.Clear()
+			stTipo = stTipo.ToUpper
 			sSql = "Insert into " & stTabla & " (Dato,Contenido,Tipo,Comentario) Values(?,"
 			cm.Parameters.AddWithValue("Dato", sDato.ToUpper)
-			If stTipo.ToUpper = "C" Or stTipo.ToUpper = "B" Or stTipo.ToUpper = "S" Or stTipo.ToUpper = "T" Then
+			If stTipo = "C" Or stTipo = "B" Or stTipo = "S" Or stTipo = "T" Then
 				sSql += "?"
 				cm.Parameters.AddWithValue("Contenido", vValor & Space(0))
-			ElseIf stTipo.ToUpper = "N" Then
+			ElseIf stTipo = "N" Then
 				sSql += "?"
 				cm.Parameters.AddWithValue("Contenido", CStr(vValor))
-			ElseIf stTipo.ToUpper = "F" Or stTipo.ToUpper = "D" Then
+			ElseIf stTipo = "F" Or stTipo = "D" Then
 				If IsDate(vValor) Then
 					sSql = sSql & "'" & Format(vValor, "yyyy-MM-dd") & "'"
 				Else
 					sSql += "'0000-00-00'"
 				End If
-			ElseIf stTipo.ToUpper = "L" Then
+			ElseIf stTipo = "L" Then
 				sSql += IIf(CBool(vValor), "1", "0")
 			End If
 			sSql = sSql & ",?,?)"
-			cm.Parameters.AddWithValue("Tipo", stTipo.ToUpper)
+			cm.Parameters.AddWithValue("Tipo", stTipo)
 			cm.Parameters.AddWithValue("Comentario", stComentario & Space(0))
 			dr.Close()
 			cm.CommandText = sSql
